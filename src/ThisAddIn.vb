@@ -311,7 +311,7 @@ Public NotInheritable Class ThisAddIn
                     ' panel is open.
                     Case "LWin"
                         Hooks.CancelKey = K
-                    Case "Table"
+                    Case "Tab"
                         If Ste IsNot Nothing Then
                             If Ste.Index > -1 Then
                                 If Ste.Ent Then
@@ -418,7 +418,7 @@ Public NotInheritable Class ThisAddIn
                                 Ste.Index = ActivateIndex
                             End If
                         End If
-                    Case "Table"
+                    Case "Tab"
                         If Ste.Index > -1 Then
                             If Ste.Ent Then
                                 Ste.ClsUIAndInfo()

@@ -239,7 +239,7 @@ Namespace Microsoft.Office.Interop.Word
         Private Shared ReadOnly Normal As New System.Drawing.Font(FontFamily.GenericSerif, 20, GraphicsUnit.Pixel)
         Private Shared ReadOnly Small As New System.Drawing.Font(FontFamily.GenericSerif, 13, GraphicsUnit.Pixel)
         Private Shared ReadOnly Measure As Graphics = Graphics.FromImage(New Bitmap(1, 1))
-        Private Shared ReadOnly Typographic As New StringFormat(StringFormat.GenericTypographic) With {.FormatFlags = StringFormatFlags.MeasureTrailingSpaces}
+        Private Shared ReadOnly Typographic As New StringFormat(StringFormat.GenericTypographic) With {.FormatFlags = StringFormat.GenericTypographic.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces}
         Private Const Edge As Integer = 20, LineHeight As Integer = 30
         Private ReadOnly Wn As Window
         Private IsClosing As Boolean
