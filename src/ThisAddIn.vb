@@ -348,11 +348,11 @@ Public NotInheritable Class ThisAddIn
                             If Ste.Index > -1 Then
                                 If Ste.Ent Then
                                     ' "D3" gives 3 and needs at least 3 candidates in Info, while
-                                    ' "D0" counts as 10. With fewer candidates the digit is typed
-                                    ' into the document.
+                                    ' "D0" counts as 10. With fewer candidates, or no search, the
+                                    ' digit is typed into the document.
                                     Dim Num As Integer = CInt(Right(K, 1))
                                     If Num = 0 Then Num = 10
-                                    If Ste IsNot Nothing Then
+                                    If Ste.FindStr <> String.Empty Then
                                         If Ste.Info.Length >= Num Then
                                             Hooks.CancelKey = K
                                         End If
@@ -387,6 +387,8 @@ Public NotInheritable Class ThisAddIn
             End If
             If Not e.Shift And Not e.Control And Not e.Alt Then
                 Dim K As String = e.KeyCode.ToString
+                ' As in CodeView, only LWin acts while there is no window state.
+                If Ste Is Nothing AndAlso K <> "LWin" Then Exit Sub
                 Select Case K
                     Case "LWin"
                         ' SortedList returns Nothing for a missing key, which happens when no

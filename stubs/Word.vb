@@ -285,6 +285,14 @@ Namespace Microsoft.Office.Interop.Word
             e.Graphics.DrawLine(Pens.Black, Caret.Left, Caret.Top, Caret.Left, Caret.Bottom)
         End Sub
 
+        ''' <summary>
+        ''' A click activates the window, as in Word, window manager or not.
+        ''' </summary>
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            Focus()
+        End Sub
+
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
             If e.Control AndAlso e.KeyCode = Keys.N Then Wn.App.NewDocument()
