@@ -290,12 +290,14 @@ Namespace Microsoft.Office.Interop.Word
         ''' </summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             MyBase.OnMouseDown(e)
+            BringToFront()
             Focus()
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
             If e.Control AndAlso e.KeyCode = Keys.N Then Wn.App.NewDocument()
+            If e.Control AndAlso e.KeyCode = Keys.W Then Close()
         End Sub
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
