@@ -9,7 +9,6 @@ Imports System.Windows.Forms
 Public Class cls_myIMEUI
     Inherits Form
 
-    Private Const WS_EX_TOOLWINDOW As Integer = &H80, WS_EX_TOPMOST As Integer = &H8, WS_EX_NOACTIVATE As Integer = &H8000000
     Private Canvas As Bitmap
 
     ''' <summary>
@@ -19,6 +18,7 @@ Public Class cls_myIMEUI
         Text = Caption
         FormBorderStyle = FormBorderStyle.None
         ShowInTaskbar = False
+        TopMost = True
         StartPosition = FormStartPosition.Manual
         Bounds = New Rectangle(X, Y, Width, Height)
         BackColor = Colour
@@ -32,14 +32,6 @@ Public Class cls_myIMEUI
     Protected Overrides ReadOnly Property ShowWithoutActivation() As Boolean
         Get
             Return True
-        End Get
-    End Property
-
-    Protected Overrides ReadOnly Property CreateParams() As CreateParams
-        Get
-            Dim P As CreateParams = MyBase.CreateParams
-            P.ExStyle = P.ExStyle Or WS_EX_TOOLWINDOW Or WS_EX_TOPMOST Or WS_EX_NOACTIVATE
-            Return P
         End Get
     End Property
 

@@ -182,3 +182,15 @@ Public NotInheritable Class Host
         If Shown(Of cls_myIMEUI)().Count > 0 Then Hand(Keys.LWin)
     End Sub
 End Class
+
+''' <summary>
+''' Tests that begin with a document window active, no message shown and its panel closed.
+''' </summary>
+Public MustInherit Class WithADocument
+
+    Protected Sub New()
+        Host.Document()
+        Host.Messages()
+        Host.ClosePanel()
+    End Sub
+End Class

@@ -2,12 +2,7 @@ Imports Word = Microsoft.Office.Interop.Word
 
 <Collection("2 with a document")>
 Public Class KeyTests
-
-    Public Sub New()
-        Host.Document()
-        Host.Messages()
-        Host.ClosePanel()
-    End Sub
+    Inherits WithADocument
 
     Private Shared Function Font(ByVal At As Integer) As Word.Font
         Return Host.Ui(Function() Host.Word.ActiveWindow.Document.Range(At, At + 1).Font)

@@ -3,12 +3,7 @@ Imports System.Reflection
 
 <Collection("2 with a document")>
 Public Class MenuTests
-
-    Public Sub New()
-        Host.Document()
-        Host.Messages()
-        Host.ClosePanel()
-    End Sub
+    Inherits WithADocument
 
     Private Shared Sub Click(ByVal Item As Func(Of frmHero, ToolStripMenuItem))
         Host.Ui(Sub() Item(Host.Tray()).PerformClick())

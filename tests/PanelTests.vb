@@ -4,12 +4,7 @@ Imports Word = Microsoft.Office.Interop.Word
 
 <Collection("2 with a document")>
 Public Class PanelTests
-
-    Public Sub New()
-        Host.Document()
-        Host.Messages()
-        Host.ClosePanel()
-    End Sub
+    Inherits WithADocument
 
     Private Shared Function Caret() As Point
         Return Host.Ui(Function()
