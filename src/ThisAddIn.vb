@@ -215,9 +215,9 @@ Public NotInheritable Class ThisAddIn
         Catch ex As Exception
             Dim U As New cls_NewMessage(ex.ToString)
         Finally
-            ' This runs even when cleanup throws. False passed as SaveChanges closes Word without
-            ' saving.
-            Application.Quit(False)
+            ' This runs even when cleanup throws. With no SaveChanges given, Word asks before closing
+            ' a document with unsaved changes.
+            Application.Quit()
         End Try
     End Sub
 
@@ -257,12 +257,13 @@ Public NotInheritable Class ThisAddIn
     Private Sub Application_WindowDeactivate(ByVal Doc As Word.Document, ByVal Wn As Word.Window) Handles Application.WindowDeactivate
         Try
             ' After a close, the closing window's panel is unloaded and its entry removed, which
-            ' keeps closed windows out of State.
+            ' keeps closed windows out of State; the mark is then cleared for later deactivations.
             If DowActivateIndex = -1 Then
                 If State.Contains(Wn.Index) Then
                     CType(State.Item(Wn.Index), cls_WinState).UnloadUI()
                     State.Remove(Wn.Index)
                 End If
+                DowActivateIndex = Wn.Index
             Else
                 DowActivateIndex = Wn.Index
                 If State.Contains(Wn.Index) Then
@@ -273,8 +274,8 @@ Public NotInheritable Class ThisAddIn
                     Tem.UIVisible = False
                 Else
                     State.Add(Wn.Index, New cls_WinState(Wn.Index))
-                    If Ste.UIIsNothing Then
-                        Ste.LoadUI(False)
+                    If CType(State.Item(Wn.Index), cls_WinState).UIIsNothing Then
+                        CType(State.Item(Wn.Index), cls_WinState).LoadUI(False)
                     End If
                 End If
             End If

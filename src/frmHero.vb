@@ -37,8 +37,9 @@ Public Class frmHero
     End Sub
 
     Private Sub 需要帮助ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 需要帮助ToolStripMenuItem.Click
-        ' The manual must sit in the add-in's own directory; explorer opens it.
-        Shell("explorer " & My.Application.Info.DirectoryPath & "\化学式输入助手WORD测试版使用说明.mht")
+        ' The manual must sit in the add-in's own directory; explorer opens it. The path is quoted,
+        ' so a directory with a space in its name still reaches explorer as one argument.
+        Shell("explorer """ & My.Application.Info.DirectoryPath & "\化学式输入助手WORD测试版使用说明.mht""")
     End Sub
 
     Private Sub TryIco_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TryIco.MouseDoubleClick

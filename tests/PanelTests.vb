@@ -68,5 +68,10 @@ Public Class PanelTests
         Host.Ui(Sub() Second.Form.Close())
         Assert.True(Shown.All(Function(F) F.IsDisposed))
         Assert.Equal({First}, Host.Word.Windows)
+        ' After the close, leaving First only hides its panel, so a new window's panel still opens.
+        Host.Press("ctrl+n")
+        Host.Ui(Sub() Host.Tray().GToolStripMenuItem.PerformClick())
+        Assert.Equal(2, Panel().Length)
+        Host.Ui(Sub() Host.Word.ActiveWindow.Form.Close())
     End Sub
 End Class
