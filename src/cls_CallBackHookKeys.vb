@@ -31,7 +31,9 @@ Public Class cls_CallBackHookKeys
         Dim e As New KeyEventArgs(CType(m.WParam.ToInt32(), Keys) Or Control.ModifierKeys)
         CancelKey = String.Empty
         RaiseEvent CodeView(e)
+        ' Read before KeyDown, whose handler may let the next key through this filter meanwhile.
+        Dim Claimed As Boolean = CancelKey = e.KeyCode.ToString()
         RaiseEvent KeyDown(e)
-        Return CancelKey = e.KeyCode.ToString()
+        Return Claimed
     End Function
 End Class

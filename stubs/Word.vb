@@ -286,11 +286,15 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         ''' <summary>
-        ''' A click activates the window, as in Word, window manager or not.
+        ''' A click activates the window, as in Word, window manager or not; topmost windows stay
+        ''' above it.
         ''' </summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             MyBase.OnMouseDown(e)
             BringToFront()
+            For Each Above As Form In System.Windows.Forms.Application.OpenForms.OfType(Of Form)().Where(Function(F) F.TopMost AndAlso F.Visible).ToList()
+                Above.BringToFront()
+            Next
             Focus()
         End Sub
 
