@@ -114,13 +114,17 @@ Public NotInheritable Class Host
     ''' Hands the hook the key's message as the message loop would; True when it was swallowed.
     ''' </summary>
     Public Shared Function Hand(ByVal Key As Keys) As Boolean
-        Dim Swallowed As Boolean = Ui(Function()
-                                          Dim Target As IntPtr = If(Word.ActiveWindow Is Nothing, IntPtr.Zero, Word.ActiveWindow.Form.Handle)
-                                          Dim M As Message = Message.Create(Target, WM_KEYDOWN, New IntPtr(Key), IntPtr.Zero)
-                                          Return Application.FilterMessage(M)
-                                      End Function)
+        Dim Swallowed As Boolean = Ui(Function() Application.FilterMessage(KeyDown(Key)))
         Settle()
         Return Swallowed
+    End Function
+
+    ''' <summary>
+    ''' The key's message to the active document window, as Word's thread receives it.
+    ''' </summary>
+    Public Shared Function KeyDown(ByVal Key As Keys) As Message
+        Dim Target As IntPtr = If(Word.ActiveWindow Is Nothing, IntPtr.Zero, Word.ActiveWindow.Form.Handle)
+        Return Message.Create(Target, WM_KEYDOWN, New IntPtr(Key), IntPtr.Zero)
     End Function
 
     Public Shared Sub Settle()

@@ -43,11 +43,10 @@ Public Class KeyTests
     Public Sub AKeyArrivingWhileTheLastIsHandledLeavesBothClaimed()
         Host.Hand(Keys.LWin)
         Dim Claimed As Boolean() = Host.Ui(Function()
-                                               Dim Target As IntPtr = Host.Word.ActiveWindow.Form.Handle
                                                Dim Second As Boolean
                                                ' The panel lets waiting messages run while it handles "t".
-                                               Host.Word.ActiveWindow.Form.BeginInvoke(New Action(Sub() Second = Application.FilterMessage(Message.Create(Target, &H100, New IntPtr(Keys.S), IntPtr.Zero))))
-                                               Return {Application.FilterMessage(Message.Create(Target, &H100, New IntPtr(Keys.T), IntPtr.Zero)), Second}
+                                               Host.Word.ActiveWindow.Form.BeginInvoke(New Action(Sub() Second = Application.FilterMessage(Host.KeyDown(Keys.S))))
+                                               Return {Application.FilterMessage(Host.KeyDown(Keys.T)), Second}
                                            End Function)
         Host.Hand(Keys.Tab)
         Assert.Equal({True, True}, Claimed)
