@@ -27,7 +27,7 @@ Public NotInheritable Class ThisAddIn
     ''' </summary>
     WithEvents Hooks As New cls_CallBackHookKeys
 
-    WithEvents Ty As New frmHero
+    WithEvents Tray As New frmHero
 
     ''' <summary>
     ''' Holds one cls_WinState per Word window, keyed by the Integer Wn.Index.
@@ -189,10 +189,10 @@ Public NotInheritable Class ThisAddIn
             ' This shared reference is set before the hook is installed and before any window
             ' event builds states that use it.
             cls_WinState.WordApp = Application
-            Ty.TryIco.ContextMenuStrip = Ty.TryMenu
-            Ty.TryIco.Icon = Ty.Icon
-            Ty.TryIco.Visible = True
-            Ty.TryIco.Text = "化学式输入助手—WORD 2007 版 " & My.Application.Info.Version.ToString
+            Tray.TrayIcon.ContextMenuStrip = Tray.TrayMenu
+            Tray.TrayIcon.Icon = Tray.Icon
+            Tray.TrayIcon.Visible = True
+            Tray.TrayIcon.Text = "化学式输入助手—WORD 2007 版 " & My.Application.Info.Version.ToString
             Hooks.SetKeysHook()
             Hooks.HookKeys = True
         Catch ex As Exception
@@ -204,7 +204,7 @@ Public NotInheritable Class ThisAddIn
 
     Private Sub ThisAddIn_Shutdown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shutdown
         Try
-            Ty.TryIco.Visible = False
+            Tray.TrayIcon.Visible = False
             Hooks.UnKeysHook()
             For I As Integer = 0 To State.Count - 1
                 ' Each panel is unloaded before the list is dropped. Once State is Nothing, no
@@ -483,7 +483,7 @@ Public NotInheritable Class ThisAddIn
     ''' <summary>
     ''' Toggles the panel from the tray in the same way as LWin.
     ''' </summary>
-    Private Sub Ty_ClickShowUI(ByVal show As Boolean) Handles Ty.ClickShowUI
+    Private Sub Tray_ClickShowUI(ByVal show As Boolean) Handles Tray.ClickShowUI
         Try
             If State.Count >= ActivateIndex Then
                 Ste = CType(State.Item(ActivateIndex), cls_WinState)

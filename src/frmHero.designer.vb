@@ -24,15 +24,15 @@ Partial Class frmHero
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmHero))
-        Me.TryIco = New System.Windows.Forms.NotifyIcon(Me.components)
-        Me.TryMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.GToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.TrayIcon = New System.Windows.Forms.NotifyIcon(Me.components)
+        Me.TrayMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.打关WinToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator
         Me.关于软件WinF1ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator
         Me.关于作者WinAToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripSeparator
-        Me.注册软件ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.报告错误ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripSeparator
         Me.需要帮助ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer
@@ -42,7 +42,7 @@ Partial Class frmHero
         Me.Button1 = New System.Windows.Forms.Button
         Me.Label1 = New System.Windows.Forms.Label
         Me.Label5 = New System.Windows.Forms.Label
-        Me.TryMenu.SuspendLayout()
+        Me.TrayMenu.SuspendLayout()
         Me.SplitContainer1.Panel1.SuspendLayout()
         Me.SplitContainer1.Panel2.SuspendLayout()
         Me.SplitContainer1.SuspendLayout()
@@ -50,22 +50,22 @@ Partial Class frmHero
         Me.TableLayoutPanel1.SuspendLayout()
         Me.SuspendLayout()
         '
-        'TryIco
+        'TrayIcon
         '
-        Me.TryIco.Text = "化学输入工具"
-        Me.TryIco.Visible = True
+        Me.TrayIcon.Text = "化学输入工具"
+        Me.TrayIcon.Visible = True
         '
-        'TryMenu
+        'TrayMenu
         '
-        Me.TryMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GToolStripMenuItem, Me.ToolStripMenuItem1, Me.关于软件WinF1ToolStripMenuItem, Me.ToolStripMenuItem2, Me.关于作者WinAToolStripMenuItem, Me.ToolStripMenuItem3, Me.注册软件ToolStripMenuItem, Me.ToolStripMenuItem4, Me.需要帮助ToolStripMenuItem})
-        Me.TryMenu.Name = "TryMenu"
-        Me.TryMenu.Size = New System.Drawing.Size(131, 138)
+        Me.TrayMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.打关WinToolStripMenuItem, Me.ToolStripMenuItem1, Me.关于软件WinF1ToolStripMenuItem, Me.ToolStripMenuItem2, Me.关于作者WinAToolStripMenuItem, Me.ToolStripMenuItem3, Me.报告错误ToolStripMenuItem, Me.ToolStripMenuItem4, Me.需要帮助ToolStripMenuItem})
+        Me.TrayMenu.Name = "TrayMenu"
+        Me.TrayMenu.Size = New System.Drawing.Size(131, 138)
         '
-        'GToolStripMenuItem
+        '打关WinToolStripMenuItem
         '
-        Me.GToolStripMenuItem.Name = "GToolStripMenuItem"
-        Me.GToolStripMenuItem.Size = New System.Drawing.Size(130, 22)
-        Me.GToolStripMenuItem.Text = "打/关(Win)"
+        Me.打关WinToolStripMenuItem.Name = "打关WinToolStripMenuItem"
+        Me.打关WinToolStripMenuItem.Size = New System.Drawing.Size(130, 22)
+        Me.打关WinToolStripMenuItem.Text = "打/关(Win)"
         '
         'ToolStripMenuItem1
         '
@@ -94,11 +94,11 @@ Partial Class frmHero
         Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
         Me.ToolStripMenuItem3.Size = New System.Drawing.Size(127, 6)
         '
-        '注册软件ToolStripMenuItem
+        '报告错误ToolStripMenuItem
         '
-        Me.注册软件ToolStripMenuItem.Name = "注册软件ToolStripMenuItem"
-        Me.注册软件ToolStripMenuItem.Size = New System.Drawing.Size(130, 22)
-        Me.注册软件ToolStripMenuItem.Text = "报告错误"
+        Me.报告错误ToolStripMenuItem.Name = "报告错误ToolStripMenuItem"
+        Me.报告错误ToolStripMenuItem.Size = New System.Drawing.Size(130, 22)
+        Me.报告错误ToolStripMenuItem.Text = "报告错误"
         '
         'ToolStripMenuItem4
         '
@@ -211,7 +211,7 @@ Partial Class frmHero
         Me.Name = "frmHero"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "关于作者"
-        Me.TryMenu.ResumeLayout(False)
+        Me.TrayMenu.ResumeLayout(False)
         Me.SplitContainer1.Panel1.ResumeLayout(False)
         Me.SplitContainer1.Panel1.PerformLayout()
         Me.SplitContainer1.Panel2.ResumeLayout(False)
@@ -222,9 +222,9 @@ Partial Class frmHero
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents TryIco As System.Windows.Forms.NotifyIcon
-    Friend WithEvents TryMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents GToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TrayIcon As System.Windows.Forms.NotifyIcon
+    Friend WithEvents TrayMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents 打关WinToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents 关于软件WinF1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
@@ -237,7 +237,7 @@ Partial Class frmHero
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents 注册软件ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 报告错误ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents 需要帮助ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -18,13 +18,13 @@ Public Class frmHero
         Me.Close()
     End Sub
 
-    Private Sub 注册软件ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 注册软件ToolStripMenuItem.Click
+    Private Sub 报告错误ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 报告错误ToolStripMenuItem.Click
         Dim NewMessage As New cls_NewMessage("    请发送邮件到author@mail.example，感谢您的支持。")
     End Sub
 
-    Private Sub GToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles GToolStripMenuItem.Click
+    Private Sub 打关WinToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 打关WinToolStripMenuItem.Click
         ' Listeners receive the menu item's Checked state as the show flag.
-        RaiseEvent ClickShowUI(Me.GToolStripMenuItem.Checked)
+        RaiseEvent ClickShowUI(Me.打关WinToolStripMenuItem.Checked)
 
     End Sub
     Public Event ClickShowUI(ByVal show As Boolean)
@@ -42,7 +42,7 @@ Public Class frmHero
         Shell("explorer """ & My.Application.Info.DirectoryPath & "\化学式输入助手WORD测试版使用说明.mht""")
     End Sub
 
-    Private Sub TryIco_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TryIco.MouseDoubleClick
+    Private Sub TrayIcon_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TrayIcon.MouseDoubleClick
         Dim NewMessage As New cls_NewMessage("请右键单击选择功能")
     End Sub
 End Class

@@ -176,7 +176,7 @@ Public NotInheritable Class Host
     ''' The add-in's tray form, which owns the tray icon and its menu.
     ''' </summary>
     Public Shared Function Tray() As frmHero
-        Return CType(GetType(ThisAddIn).GetField("_Ty", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(化学式输入助手__WORD版___免费测试版.Globals.ThisAddIn), frmHero)
+        Return CType(GetType(ThisAddIn).GetField("_Tray", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(化学式输入助手__WORD版___免费测试版.Globals.ThisAddIn), frmHero)
     End Function
 
     ''' <summary>

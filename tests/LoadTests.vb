@@ -3,7 +3,7 @@ Public Class LoadTests
 
     <Fact>
     Public Sub LoadingPutsTheAddInIntoWordWithItsTrayIcon()
-        Dim Icon As NotifyIcon = Host.Tray().TryIco
+        Dim Icon As NotifyIcon = Host.Tray().TrayIcon
         Assert.Same(Host.AddIn, 化学式输入助手__WORD版___免费测试版.Globals.ThisAddIn)
         Assert.True(Icon.Visible)
         Assert.StartsWith("化学式输入助手—WORD 2007 版", Icon.Text)
@@ -16,7 +16,7 @@ Public Class LoadTests
         Const Ask As String = "请打开或新建WORD文档后再使用本软件！"
         Assert.True(Host.Hand(Keys.LWin))
         Assert.Equal({Ask}, Host.Messages())
-        Host.Ui(Sub() Host.Tray().GToolStripMenuItem.PerformClick())
+        Host.Ui(Sub() Host.Tray().打关WinToolStripMenuItem.PerformClick())
         Assert.Equal({Ask}, Host.Messages())
         Assert.Empty(Host.Shown(Of cls_myIMEUI)())
         Host.Document()

@@ -12,9 +12,9 @@ Public Class MenuTests
 
     <Fact>
     Public Sub TheToggleOpensAndClosesThePanel()
-        Click(Function(T) T.GToolStripMenuItem)
+        Click(Function(T) T.打关WinToolStripMenuItem)
         Assert.Equal(2, Host.Shown(Of cls_myIMEUI)().Count)
-        Click(Function(T) T.GToolStripMenuItem)
+        Click(Function(T) T.打关WinToolStripMenuItem)
         Assert.Empty(Host.Shown(Of cls_myIMEUI)())
     End Sub
 
@@ -40,7 +40,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub ReportingAnErrorGivesTheAddress()
-        Click(Function(T) T.注册软件ToolStripMenuItem)
+        Click(Function(T) T.报告错误ToolStripMenuItem)
         Assert.Equal({"    请发送邮件到author@mail.example，感谢您的支持。"}, Host.Messages())
     End Sub
 
@@ -71,7 +71,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub DoubleClickingTheIconPointsToTheMenu()
-        Host.Ui(Sub() GetType(NotifyIcon).GetMethod("OnMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Host.Tray().TryIco, {New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)}))
+        Host.Ui(Sub() GetType(NotifyIcon).GetMethod("OnMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Host.Tray().TrayIcon, {New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)}))
         Assert.Equal({"请右键单击选择功能"}, Host.Messages())
     End Sub
 End Class

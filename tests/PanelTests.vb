@@ -70,7 +70,7 @@ Public Class PanelTests
         Assert.Equal({First}, Host.Word.Windows)
         ' After the close, leaving First only hides its panel, so a new window's panel still opens.
         Host.Press("ctrl+n")
-        Host.Ui(Sub() Host.Tray().GToolStripMenuItem.PerformClick())
+        Host.Ui(Sub() Host.Tray().打关WinToolStripMenuItem.PerformClick())
         Assert.Equal(2, Panel().Length)
         Host.Ui(Sub() Host.Word.ActiveWindow.Form.Close())
     End Sub

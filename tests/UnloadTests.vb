@@ -4,7 +4,7 @@ Public Class UnloadTests
     <Fact>
     Public Sub ClosingWordsLastWindowUnloadsTheAddIn()
         Host.Document()
-        Dim Icon As NotifyIcon = Host.Tray().TryIco
+        Dim Icon As NotifyIcon = Host.Tray().TrayIcon
         Host.Ui(Sub()
                     For Each Wn As Microsoft.Office.Interop.Word.Window In Host.Word.Windows.ToArray()
                         Wn.Form.Close()
