@@ -36,13 +36,13 @@ Public NotInheritable Class ThisAddIn
     ''' <summary>
     ''' Stays False until Word raises Startup, and both key handlers ignore every key until then.
     ''' </summary>
-    Dim StUp As Boolean
+    Dim StartedUp As Boolean
     Dim ActivateIndex As Integer
     ''' <summary>
     ''' A value of -1 marks a pending document close, so the next deactivation discards that
     ''' window's state instead of only hiding its panel.
     ''' </summary>
-    Dim DowActivateIndex As Integer
+    Dim DeactivateIndex As Integer
     ''' <summary>
     ''' The window state that keys act on. Its panel counts as active only while Index &gt; -1 and
     ''' Ent is True.
@@ -222,11 +222,11 @@ Public NotInheritable Class ThisAddIn
     End Sub
 
     Private Sub Application_DocumentBeforeClose(ByVal Doc As Word.Document, ByRef Cancel As Boolean) Handles Application.DocumentBeforeClose
-        DowActivateIndex = -1
+        DeactivateIndex = -1
     End Sub
 
     Private Sub Application_Startup() Handles Application.Startup
-        StUp = True
+        StartedUp = True
     End Sub
 
     ''' <summary>
@@ -258,14 +258,14 @@ Public NotInheritable Class ThisAddIn
         Try
             ' After a close, the closing window's panel is unloaded and its entry removed, which
             ' keeps closed windows out of State; the mark is then cleared for later deactivations.
-            If DowActivateIndex = -1 Then
+            If DeactivateIndex = -1 Then
                 If State.Contains(Wn.Index) Then
                     CType(State.Item(Wn.Index), cls_WinState).UnloadUI()
                     State.Remove(Wn.Index)
                 End If
-                DowActivateIndex = Wn.Index
+                DeactivateIndex = Wn.Index
             Else
-                DowActivateIndex = Wn.Index
+                DeactivateIndex = Wn.Index
                 If State.Contains(Wn.Index) Then
                     Dim Tem As cls_WinState = CType(State.Item(Wn.Index), cls_WinState)
                     If Tem.UIIsNothing Then
@@ -298,7 +298,7 @@ Public NotInheritable Class ThisAddIn
     ''' </summary>
     Private Sub Hooks_CodeView(ByVal e As System.Windows.Forms.KeyEventArgs) Handles Hooks.CodeView
         Try
-            If Not StUp Then
+            If Not StartedUp Then
                 Exit Sub
             End If
             ' Any key combined with Shift, Ctrl or Alt is never claimed, so shortcuts keep
@@ -383,7 +383,7 @@ Public NotInheritable Class ThisAddIn
     ''' </summary>
     Private Sub Hooks_KeyDown(ByVal e As System.Windows.Forms.KeyEventArgs) Handles Hooks.KeyDown
         Try
-            If Not StUp Then
+            If Not StartedUp Then
                 Exit Sub
             End If
             If Not e.Shift And Not e.Control And Not e.Alt Then
