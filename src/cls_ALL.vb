@@ -106,7 +106,7 @@ Public Class cls_WinState
             Dim a As New cls_NewMessage(ex.ToString())
         End Try
     End Sub
-    Public Function DrawFind() As Boolean
+    Public Sub DrawFind()
         If UI IsNot Nothing AndAlso Info IsNot Nothing Then
             UI.DrawMolecule(FindStr.PadRight(10) & Info(0).Code, 8, 8, True, "宋体")
             UISelect.clsGr()
@@ -120,16 +120,15 @@ Public Class cls_WinState
                 If i = 9 Then
                     ' The tenth entry is labelled 0, so the labels run 1 to 9 then 0, one per
                     ' digit key.
-                    txt = -1
+                    txt = "0"
                 Else
-                    txt = i
+                    txt = (i + 1).ToString()
                 End If
-                txt = (CInt(txt) + 1).ToString().PadRight(2)
                 ' Rows are 14 px apart, e.g. row 3 at y = 50.
-                UISelect.DrawMolecule(txt & Info(i).Code, 8, i * 14 + 8, False, "宋体")
+                UISelect.DrawMolecule(txt.PadRight(2) & Info(i).Code, 8, i * 14 + 8, False, "宋体")
             Next
         End If
-    End Function
+    End Sub
     ''' <summary>
     ''' 获取指定分配的窗口插入点
     ''' </summary>
@@ -138,7 +137,6 @@ Public Class cls_WinState
             If WordApp.Selection Is Nothing Then
                 Return New Point(0, 0)
             End If
-            Dim ow As Boolean = WordApp.Options.Overtype
             Dim mr As Microsoft.Office.Interop.Word.Range = WordApp.Selection.Range
             Dim X As Integer, Y As Integer, W As Integer, H As Integer
             If Not mr Is Nothing Then WordApp.ActiveWindow.GetPoint(X, Y, W, H, mr)
@@ -217,8 +215,8 @@ Public Class cls_WinState
             Dim E As Integer = mlName.Code.Length - 1
             Dim Sub1 As Boolean, Super As Boolean
             For i As Integer = 0 To E
-                Dim sss As String = Mid(mlName.Code, i + 1, 1)
-                Select Case sss
+                Dim Character As String = Mid(mlName.Code, i + 1, 1)
+                Select Case Character
                     Case "," : Sub1 = True
                     Case "'" : Super = True
                     Case Else
@@ -232,7 +230,7 @@ Public Class cls_WinState
                             ToNone()
                         End If
                         ' Markers are never typed, so the output can be shorter than Code.
-                        WordApp.Selection.TypeText(sss)
+                        WordApp.Selection.TypeText(Character)
                         Sub1 = False
                         Super = False
                 End Select

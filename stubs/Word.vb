@@ -12,10 +12,6 @@ Namespace Microsoft.Office.Interop.Word
         wdIMEModeOff = 2
     End Enum
 
-    Public Class Options
-        Public Property Overtype As Boolean
-    End Class
-
     ''' <summary>
     ''' Subscript and Superscript are -1 when on and 0 when off; read from a range whose characters
     ''' differ, they are 9999999.
@@ -32,7 +28,6 @@ Namespace Microsoft.Office.Interop.Word
         Public Event WindowDeactivate(ByVal Doc As Document, ByVal Wn As Window)
         Public Event WindowSize(ByVal Doc As Document, ByVal Wn As Window)
 
-        Public ReadOnly Property Options As New Options
         Public ReadOnly Property Windows As New List(Of Window)
         Public ReadOnly Property ActiveWindow As Window
         Private ReadOnly MessageLoop As New ApplicationContext
