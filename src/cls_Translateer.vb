@@ -701,16 +701,13 @@ Public Class cls_Translateer
             Return Nothing
         End If
         Dim nCount, nItem, nIndex As Integer
-        Dim curName As MoleculeName = Nothing
-        Dim pyArray As String() = Nothing
+        Dim curName As MoleculeName
+        Dim pyArray As String()
         Dim result As MoleculeName() = Nothing
-        nCount = 0
         ' Entries are scanned in the order they were added, and results keep that order. Moving a
         ' line in the shared constructor changes where its entry shows up in the list a user picks
         ' from.
         For nIndex = 0 To StrToMolecule.Count - 1
-            pyArray = Nothing
-
             ' Every element of the list must be a MoleculeName. Words hands out this same list, so
             ' anything else added through it makes this cast throw on the next search.
             curName = CType(StrToMolecule(nIndex), MoleculeName)
@@ -748,10 +745,10 @@ Public Class cls_Translateer
         Dim byteCode As Byte() = New Byte(1) {}
         ' Mid is 1-based, so this takes characters 1 and 2. A character that is not a hex digit
         ' makes CByte throw.
-        byteCode(0) = CByte(("&H" + Mid(coding, 1, 2)))
+        byteCode(0) = CByte("&H" & Mid(coding, 1, 2))
         ' Characters 3 and 4 form the second byte. With only three characters, the single
         ' remaining digit becomes the whole byte, so "B0A" gives &HB0 and &H0A.
-        byteCode(1) = CByte(("&H" + Mid(coding, 3, 2)))
+        byteCode(1) = CByte("&H" & Mid(coding, 3, 2))
         ' A byte pair that is not a GB2312 character is decoded through the encoding's fallback
         ' instead of raising an error, so the caller gets a replacement character rather than an
         ' exception.
