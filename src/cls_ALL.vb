@@ -26,7 +26,7 @@ Public Class cls_WinState
     Public Index As Integer
     Public FindStr As String
     Public Info() As MoleculeName
-    Private ImeMode As System.Windows.Forms.ImeMode
+    Private ImeMode As Microsoft.Office.Interop.Word.WdIMEMode
     Private SuperMode As Boolean
     Private SubMode As Boolean
     ''' <summary>
